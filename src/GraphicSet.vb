@@ -278,9 +278,8 @@ Public Class LayerPaintBox
     Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
 
 
-        ' SourceCopy makes the base picture replace the control surface instead of blending with
-        ' it.
-        pe.Graphics.CompositingMode = CompositingMode.SourceCopy
+        ' The base picture is filled with BackColor, so drawing it over the control surface gives
+        ' the same picture for any opaque BackColor.
         pe.Graphics.DrawImage(_baseBmp, 0, 0)
 
 
@@ -338,10 +337,10 @@ Public Class LayerPaintBox
         g.Dispose()
 
 
-        For Each u As Bitmap In stockImage
-            Dim v As Bitmap = CType(u.Clone, System.Drawing.Bitmap)
-            u = New Bitmap(maxW, maxH)
-            Dim h As Graphics = Graphics.FromImage(u)
+        For n As Integer = 0 To stockImage.Count - 1
+            Dim v As Bitmap = CType(stockImage(n).Clone, System.Drawing.Bitmap)
+            stockImage(n) = New Bitmap(maxW, maxH)
+            Dim h As Graphics = Graphics.FromImage(stockImage(n))
             h.DrawImage(v, 0, 0)
             h.Dispose()
         Next
@@ -652,12 +651,14 @@ Public Class PointsMemory
     End Sub
 
     Public Sub DrawAllLineRotate(ByRef g As Graphics, ByVal center As PointF, ByVal angle As Single, Optional ByVal mode As LineType = LineType.Lines)
-        Select Case mode
-            Case LineType.Line
-                NowSegment.DrawLineRotate(g, center, angle)
-            Case LineType.Lines
-                NowSegment.DrawLinesRotate(g, center, angle)
-        End Select
+        For Each segment As LineSegment In AllSegments
+            Select Case mode
+                Case LineType.Line
+                    segment.DrawLineRotate(g, center, angle)
+                Case LineType.Lines
+                    segment.DrawLinesRotate(g, center, angle)
+            End Select
+        Next
     End Sub
     Public Sub DrawToNowLine(ByRef g As Graphics, Optional ByVal mode As LineType = LineType.Lines)
         ' Draws segments 0 through the current one inclusive and leaves out any after it.

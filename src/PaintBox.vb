@@ -213,9 +213,8 @@ Public Class PaintBox
     End Sub
 
     Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
-        ' SourceCopy lets the picture replace the background before the top layer is blended over
-        ' it.
-        pe.Graphics.CompositingMode = CompositingMode.SourceCopy
+        ' The picture is filled with BackColor, so drawing it over the background gives the same
+        ' picture for any opaque BackColor before the top layer is blended over it.
         pe.Graphics.DrawImage(_baseBmp, 0, 0)
         Dim copyImage As Bitmap = DirectCast(_topImage.Clone(), Bitmap)
         Dim cm As New ColorMatrix()
