@@ -92,7 +92,9 @@ Public Class BrushSetControl
         g.SmoothingMode = beftype
     End Sub
     Public Sub DrawLine(ByRef g As Graphics, ByVal color As Color, ByVal point1 As Point, ByVal point2 As Point)
-        DrawLine(g, New SolidBrush(color), point1, point2)
+        Using brush As New SolidBrush(color)
+            DrawLine(g, brush, point1, point2)
+        End Using
     End Sub
 
     ''' <summary>
@@ -108,12 +110,12 @@ Public Class BrushSetControl
         ' fill is passed ByVal, so moving it here leaves the caller's rectangle unchanged.
         fill.Offset(CType(point1, PointF))
         For i As Integer = 0 To reDraw
+            g.FillEllipse(brush, fill)
             ' When both points are equal the count is zero, the division is skipped and the loop
             ' stamps once at point1.
             If Not (reDraw = 0) Then
                 fill.Offset(dx / reDraw, dy / reDraw)
             End If
-            g.FillEllipse(brush, fill)
         Next
     End Sub
     Public Shared Sub DrawLineByEllipse(ByRef g As Graphics, ByVal brush As SolidBrush, ByVal point1 As Point, ByVal point2 As Point, ByVal width As Integer, ByVal height As Integer)
@@ -128,10 +130,10 @@ Public Class BrushSetControl
         Dim reDraw As Single = IIf(Math.Abs(dx) > Math.Abs(dy), Math.Abs(dx), Math.Abs(dy))
         fill.Offset(point1)
         For i As Integer = 0 To reDraw
+            g.FillRectangle(brush, fill)
             If Not (reDraw = 0) Then
                 fill.Offset(dx / reDraw, dy / reDraw)
             End If
-            g.FillRectangle(brush, fill)
         Next
     End Sub
     Public Shared Sub DrawLineByRectangle(ByRef g As Graphics, ByVal brush As SolidBrush, ByVal point1 As Point, ByVal point2 As Point, ByVal width As Integer, ByVal height As Integer)

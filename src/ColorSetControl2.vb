@@ -86,7 +86,8 @@ Public Class ColorSetControl2
     End Property
 
     ''' <summary>
-    ''' H, S and V always go to the HSV view, whatever the current mode.
+    ''' H, S and V always go to the HSV view; in RGB mode the RGB view is updated too and
+    ''' ColorChanged is raised, since the HSV view's own event is then ignored.
     ''' </summary>
     <System.ComponentModel.Description("色相です"), System.ComponentModel.Category("HSV色設定")> _
     Public Property H() As Integer
@@ -95,6 +96,7 @@ Public Class ColorSetControl2
         End Get
         Set(ByVal value As Integer)
             Me.HsvGraphicSetControl1.H = value
+            If Me.Mode = ColorMode.RGB Then Me.RgbColorSetControl1.ColorNoEvent = Me.HsvGraphicSetControl1.Color : RaiseEvent ColorChanged(Me, New EventArgs)
         End Set
     End Property
 
@@ -105,6 +107,7 @@ Public Class ColorSetControl2
         End Get
         Set(ByVal value As Integer)
             Me.HsvGraphicSetControl1.S = value
+            If Me.Mode = ColorMode.RGB Then Me.RgbColorSetControl1.ColorNoEvent = Me.HsvGraphicSetControl1.Color : RaiseEvent ColorChanged(Me, New EventArgs)
         End Set
     End Property
 
@@ -115,6 +118,7 @@ Public Class ColorSetControl2
         End Get
         Set(ByVal value As Integer)
             Me.HsvGraphicSetControl1.V = value
+            If Me.Mode = ColorMode.RGB Then Me.RgbColorSetControl1.ColorNoEvent = Me.HsvGraphicSetControl1.Color : RaiseEvent ColorChanged(Me, New EventArgs)
         End Set
     End Property
 

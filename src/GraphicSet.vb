@@ -39,6 +39,10 @@ Public Class LayerPaintBox
     ''' </summary>
     Sub Reflect()
 
+        ' The picture as it was before the first merge becomes the first entry, so the first
+        ' stroke can be undone too.
+        If stockImage.Count = 0 Then SetStock(_baseBmp)
+
         '下絵に上絵を書き込む
         Dim g As Graphics = Graphics.FromImage(_baseBmp)
         Dim u As Bitmap = CType(Me._topImage.Clone, System.Drawing.Bitmap)
@@ -57,9 +61,12 @@ Public Class LayerPaintBox
         g.DrawImage(u, New Rectangle(0, 0, u.Width, u.Height), 0, 0, u.Width, u.Height, GraphicsUnit.Pixel, ia)
 
         g.Dispose()
+        u.Dispose()
+        ia.Dispose()
 
         ' The top layer is reset to a fresh copy of the transparent template, so _transparentImage
         ' must never be drawn on.
+        Me._topImage.Dispose()
         Me._topImage = CType(Me._transparentImage.Clone, System.Drawing.Bitmap)
         ' History is recorded after the merge, so each entry is a merged base picture and Undo
         ' cannot bring back an unmerged layer.
@@ -70,6 +77,7 @@ Public Class LayerPaintBox
         If _drawNo <= 0 Then Return
         _drawNo -= 1
         ' A clone is taken so drawing after Undo leaves the stored entry intact.
+        _baseBmp.Dispose()
         _baseBmp = CType(stockImage(_drawNo).Clone, System.Drawing.Bitmap)
         Me.Refresh()
     End Sub
@@ -77,6 +85,7 @@ Public Class LayerPaintBox
         ' Also returns when the history is empty, since Count - 1 is then -1.
         If _drawNo >= stockImage.Count - 1 Then Return
         _drawNo += 1
+        _baseBmp.Dispose()
         _baseBmp = CType(stockImage(_drawNo).Clone, System.Drawing.Bitmap)
         Me.Refresh()
     End Sub
@@ -152,12 +161,12 @@ Public Class LayerPaintBox
         Dim g As Graphics = Graphics.FromImage(_topImage)
         g.SmoothingMode = smooth
         For i As Integer = 0 To CInt(a)
+            g.FillEllipse(brush, rect)
             ' When both points coincide, a is 0, the offset is skipped and a single ellipse is
             ' drawn.
             If Not a = 0 Then
                 rect.Offset(x / a, y / a)   'X,Yだけずらす
             End If
-            g.FillEllipse(brush, rect)
         Next
         g.Dispose()
         brush.Dispose()
@@ -218,8 +227,12 @@ Public Class LayerPaintBox
     ''' <param name="fileName">ファイルパス</param>
     Public Sub Load(ByVal fileName As String)
         ' Loading resets the history, so the loaded picture is its only entry and Undo has nothing
-        ' before it.
-        _baseBmp = CType(System.Drawing.Image.FromFile(fileName), System.Drawing.Bitmap)
+        ' before it. The picture is a copy, so the file's image can be disposed and the file is not
+        ' kept locked.
+        Dim loaded As Image = System.Drawing.Image.FromFile(fileName)
+        _baseBmp.Dispose()
+        _baseBmp = New Bitmap(loaded)
+        loaded.Dispose()
         stockImage.Clear()
         _drawNo = 0
         SetStock(_baseBmp)
@@ -305,6 +318,8 @@ Public Class LayerPaintBox
          GraphicsUnit.Pixel, _
          ia _
         )
+        u.Dispose()
+        ia.Dispose()
 
     End Sub
 
@@ -330,19 +345,24 @@ Public Class LayerPaintBox
         '上写像
         _topImage = CType(_transparentImage.Clone, System.Drawing.Bitmap)
         '下写像を書き込み
+        _baseBmp.Dispose()
         _baseBmp = New Bitmap(maxW, maxH)
         ClearBackImage(_baseBmp, Me.BackColor)
         Dim g As Graphics = Graphics.FromImage(_baseBmp)
         g.DrawImage(tmp, 0, 0)
         g.Dispose()
+        tmp.Dispose()
 
 
+        ' History copies are widened the same way, with the new area in BackColor.
         For n As Integer = 0 To stockImage.Count - 1
-            Dim v As Bitmap = CType(stockImage(n).Clone, System.Drawing.Bitmap)
+            Dim v As Bitmap = stockImage(n)
             stockImage(n) = New Bitmap(maxW, maxH)
+            ClearBackImage(stockImage(n), Me.BackColor)
             Dim h As Graphics = Graphics.FromImage(stockImage(n))
             h.DrawImage(v, 0, 0)
             h.Dispose()
+            v.Dispose()
         Next
         Me.Refresh()
 
@@ -416,7 +436,7 @@ Public Class PointsMemory
         ''' </summary>
         Public Property Pen() As Pen
             Get
-                ' Every read creates a new Pen.
+                ' Every read creates a new Pen, which the caller disposes.
                 Return New Pen(_color, _width)
             End Get
             Set(ByVal value As Pen)
@@ -436,7 +456,9 @@ Public Class PointsMemory
             ' GDI+ needs at least two points for DrawLines and DrawCurve, so shorter segments draw
             ' nothing.
             If _points.Count <= 1 Then Return
-            g.DrawLines(Pen, _points.ToArray)
+            Using p As Pen = Pen
+                g.DrawLines(p, _points.ToArray)
+            End Using
 
         End Sub
 
@@ -461,9 +483,11 @@ Public Class PointsMemory
             g.TranslateTransform(center.X, center.Y)
             g.RotateTransform(angle)
             g.TranslateTransform(-center.X, -center.Y)
-            For i As Integer = 0 To _points.Count - 2
-                g.DrawLine(Pen, _points(i), _points(i + 1))
-            Next
+            Using p As Pen = Pen
+                For i As Integer = 0 To _points.Count - 2
+                    g.DrawLine(p, _points(i), _points(i + 1))
+                Next
+            End Using
             g.TranslateTransform(center.X, center.Y)
             g.RotateTransform(-angle)
             g.TranslateTransform(-center.X, -center.Y)
@@ -471,18 +495,24 @@ Public Class PointsMemory
 
         Public Sub DrawLine(ByRef g As Graphics)
             If _points.Count <= 1 Then Return
-            For i As Integer = 0 To _points.Count - 2
-                g.DrawLine(Pen, _points(i), _points(i + 1))
-            Next
+            Using p As Pen = Pen
+                For i As Integer = 0 To _points.Count - 2
+                    g.DrawLine(p, _points(i), _points(i + 1))
+                Next
+            End Using
         End Sub
         Public Sub DrawCurve(ByRef g As Graphics)
             If _points.Count <= 1 Then Return
-            g.DrawCurve(Pen, _points.ToArray)
+            Using p As Pen = Pen
+                g.DrawCurve(p, _points.ToArray)
+            End Using
         End Sub
 
         Public Sub DrawCurve(ByRef g As Graphics, ByVal tension As Single)
             If _points.Count <= 1 Then Return
-            g.DrawCurve(Pen, _points.ToArray, tension)
+            Using p As Pen = Pen
+                g.DrawCurve(p, _points.ToArray, tension)
+            End Using
         End Sub
     End Class
 
@@ -704,8 +734,12 @@ Public Class PointsMemory
         Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
         ' The binder limits which types the file can create.
         bf.Binder = New PointsMemoryBinder
-        Dim obj As Object = bf.Deserialize(fs)
-        fs.Close()
+        Dim obj As Object
+        Try
+            obj = bf.Deserialize(fs)
+        Finally
+            fs.Close()
+        End Try
         Return CType(obj, PointsMemory)
     End Function
 End Class

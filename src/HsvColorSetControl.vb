@@ -316,6 +316,7 @@ Public Class HsvColorSetControl
         For i As Integer = 0 To pboxSLv.Width - 1
             Dim pen As New Pen(HSVtoRGB(HSV.H, CInt(100 * i / pboxSLv.Width), HSV.V))
             e.Graphics.DrawLine(pen, i, 0, i, pboxSLv.Height)
+            pen.Dispose()
         Next
         ' The marker is drawn last so that it sits on top of the gradient.
         e.Graphics.DrawLine(Pens.White, x, 0, x, pboxSLv.Height)
@@ -326,6 +327,7 @@ Public Class HsvColorSetControl
         For i As Integer = 0 To pboxVLv.Width - 1
             Dim pen As New Pen(HSVtoRGB(HSV.H, HSV.S, CInt(100 * i / pboxVLv.Width)))
             e.Graphics.DrawLine(pen, i, 0, i, pboxVLv.Height)
+            pen.Dispose()
         Next
         e.Graphics.DrawLine(Pens.White, x, 0, x, pboxVLv.Height)
     End Sub

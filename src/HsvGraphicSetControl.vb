@@ -87,10 +87,13 @@ Public Class HsvGraphicSetControl
 
                     c = HsvColorSetControl.HSVtoRGB(GetAngle(centerPos, New PointF(x, y)), 100, 100)
 
-                    g.FillRectangle(New SolidBrush(c), x, y, 1, 1)
+                    Dim cb = New SolidBrush(c)
+                    g.FillRectangle(cb, x, y, 1, 1)
+                    cb.Dispose()
                 Else
                     Dim sb = New SolidBrush(Color.FromArgb(0, 255, 255, 255))
                     g.FillRectangle(sb, x, y, 1, 1)
+                    sb.Dispose()
                 End If
             Next
         Next
@@ -453,6 +456,7 @@ Public Class HsvGraphicSetControl
         For x As Integer = 0 To Me.pboxTransLv.Width - 1
             Dim p As New Pen(Color.FromArgb(x / Me.pboxTransLv.Width * 255, Me.Color.R, Me.Color.G, Me.Color.B))
             e.Graphics.DrawLine(p, x, 0, x, Me.pboxTransLv.Height)
+            p.Dispose()
         Next
 
         Dim cursorCenter_x = CInt(Me.Transparency * Me.pboxTransLv.Width / 255.0F)

@@ -27,8 +27,8 @@ Option Strict On
 #Region "メソッド"
 
     ''' <summary>
-    ''' Drops any redo entries past the current position, evicts the oldest once maxNum images are
-    ''' held, and stores a clone, so the caller keeps ownership of img.
+    ''' Drops and disposes any redo entries past the current position, evicts and disposes the oldest
+    ''' once maxNum images are held, and stores a clone, so the caller keeps ownership of img.
     ''' </summary>
     Public Sub Add(ByVal img As Image)
         If img Is Nothing Then
@@ -38,10 +38,14 @@ Option Strict On
         End If
 
         If Me._nowNo < Me._buffer.Count - 1 Then
+            For i As Integer = Me._nowNo + 1 To Me._buffer.Count - 1
+                Me._buffer(i).Dispose()
+            Next
             Me._buffer.RemoveRange(Me._nowNo + 1, Me._buffer.Count - Me._nowNo - 1)
         End If
 
         If Me._buffer.Count = _maxNum Then
+            Me._buffer(0).Dispose()
             Me._buffer.RemoveAt(0)
         End If
 
@@ -74,6 +78,9 @@ Option Strict On
         If Me._nowNo < 0 Then Me._nowNo = 0
     End Sub
     Public Sub clear()
+        For Each img As Image In Me._buffer
+            img.Dispose()
+        Next
         Me._buffer.Clear()
         Me._nowNo = -1
     End Sub

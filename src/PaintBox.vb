@@ -36,6 +36,9 @@ Public Class PaintBox
     ''' the result as a new history entry.
     ''' </summary>
     Public Sub Reflect()
+        ' The picture as it was before the first merge becomes the first entry, so the first
+        ' stroke can be undone too.
+        If stockImage.Count = 0 Then SetStock(_baseBmp)
         Dim g As Graphics = Graphics.FromImage(_baseBmp)
         Dim copyImage As Bitmap = DirectCast(_topImage.Clone(), Bitmap)
         Dim cm As New ColorMatrix()
@@ -54,7 +57,10 @@ Public Class PaintBox
         g.DrawImage(copyImage, New Rectangle(0, 0, copyImage.Width, copyImage.Height), _
             0, 0, copyImage.Width, copyImage.Height, GraphicsUnit.Pixel, ia)
         g.Dispose()
+        copyImage.Dispose()
+        ia.Dispose()
 
+        _topImage.Dispose()
         _topImage = DirectCast(_transparentImage.Clone(), Bitmap)
 
         SetStock(_baseBmp)
@@ -65,6 +71,7 @@ Public Class PaintBox
         If _drawNo <= 0 Then : Return : End If
 
         _drawNo -= 1
+        _baseBmp.Dispose()
         _baseBmp = DirectCast(stockImage.Item(_drawNo).Clone, Bitmap)
         Me.Refresh()
     End Sub
@@ -73,6 +80,7 @@ Public Class PaintBox
         If _drawNo >= stockImage.Count - 1 Then : Return : End If
 
         _drawNo += 1
+        _baseBmp.Dispose()
         _baseBmp = DirectCast(stockImage.Item(_drawNo).Clone, Bitmap)
         Me.Refresh()
     End Sub
@@ -121,12 +129,12 @@ Public Class PaintBox
         Dim gra As System.Drawing.Graphics = Graphics.FromImage(_topImage)
         gra.SmoothingMode = smooth
         For i As Integer = 0 To CInt(loopCount)
+            gra.FillEllipse(b, gradientRect)
             ' Equal points give a zero count, so one ellipse is filled and no division by zero
             ' happens.
             If loopCount <> 0 Then
                 gradientRect.Offset(xLen / loopCount, yLen / loopCount)
             End If
-            gra.FillEllipse(b, gradientRect)
         Next
         gra.Dispose()
         b.Dispose()
@@ -167,11 +175,14 @@ Public Class PaintBox
     End Sub
 
     ''' <summary>
-    ''' History restarts with the loaded image alone. Bitmap.FromFile keeps the file locked while
-    ''' the image is in use.
+    ''' History restarts with the loaded image alone. The picture is copied from the file's image,
+    ''' which is then disposed, so the file is not kept locked.
     ''' </summary>
     Public Sub Load(ByVal fileName As String)
-        _baseBmp = DirectCast(DirectCast(Bitmap.FromFile(fileName), Image), Bitmap)
+        Dim loaded As Image = Bitmap.FromFile(fileName)
+        _baseBmp.Dispose()
+        _baseBmp = New Bitmap(loaded)
+        loaded.Dispose()
         stockImage.Clear()
         _drawNo = 0
         SetStock(_baseBmp)
@@ -232,6 +243,8 @@ Public Class PaintBox
 
         pe.Graphics.DrawImage(copyImage, New Rectangle(0, 0, copyImage.Width, copyImage.Height), _
             0, 0, copyImage.Width, copyImage.Height, GraphicsUnit.Pixel, ia)
+        copyImage.Dispose()
+        ia.Dispose()
 
     End Sub
 
@@ -248,21 +261,25 @@ Public Class PaintBox
         _transparentImage = New Bitmap(maxW, maxH)
         MakeTranslateImage(_transparentImage)
         _topImage = DirectCast(_transparentImage.Clone(), Bitmap)
+        _baseBmp.Dispose()
         _baseBmp = New Bitmap(maxW, maxH)
         ClearBackImage(_baseBmp, Me.BackColor)
         g = Graphics.FromImage(_baseBmp)
         g.DrawImage(tmpIMG, 0, 0)
         g.Dispose()
+        tmpIMG.Dispose()
 
-        ' History copies are widened too, so Undo and Redo swap in bitmaps of the current canvas
-        ' size.
+        ' History copies are widened too, with the new area in BackColor, so Undo and Redo swap in
+        ' bitmaps of the current canvas size.
         For n As Integer = 0 To stockImage.Count - 1
 
-            tmpIMG = DirectCast(stockImage(n).Clone(), Bitmap)
+            tmpIMG = stockImage(n)
             stockImage(n) = New Bitmap(maxW, maxH)
+            ClearBackImage(stockImage(n), Me.BackColor)
             g = Graphics.FromImage(stockImage(n))
             g.DrawImage(tmpIMG, 0, 0)
             g.Dispose()
+            tmpIMG.Dispose()
         Next
 
         Me.Refresh()

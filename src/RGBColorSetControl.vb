@@ -20,11 +20,14 @@ Public Class RGBColorSetControl
         selectedPoint.Y = e.Y
 
         ' While dragging, the mouse can report points outside the image, and GetPixel throws for
-        ' out-of-range coordinates.
-        If selectedPoint.X < 0 Or selectedPoint.Y < 0 Or selectedPoint.X >= My.Resources.色.Width _
-        Or selectedPoint.Y >= My.Resources.色.Height Then Return
+        ' out-of-range coordinates. Each read of the resource makes a new bitmap, so it is read once
+        ' and disposed.
+        Dim palette As Bitmap = My.Resources.色
+        If selectedPoint.X < 0 Or selectedPoint.Y < 0 Or selectedPoint.X >= palette.Width _
+        Or selectedPoint.Y >= palette.Height Then palette.Dispose() : Return
 
-        Color = My.Resources.色.GetPixel(selectedPoint.X, selectedPoint.Y)
+        Color = palette.GetPixel(selectedPoint.X, selectedPoint.Y)
+        palette.Dispose()
 
 
         A = alfa

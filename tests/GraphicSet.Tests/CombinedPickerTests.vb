@@ -96,8 +96,9 @@ Public Class CombinedPickerTests
             c.Color = Color.Lime
             Assert.Equal(120, c.H)
             c.V = 0
-            Assert.Equal(Color.Lime.ToArgb(), c.Color.ToArgb())
+            Assert.Equal(Color.Black.ToArgb(), c.Color.ToArgb())
             Assert.Equal(0, wheel.V)
+            Assert.Equal(5, events)
             Dim back As New Bitmap(2, 2)
             c.TransparencyBackImage = back
             Assert.Same(back, CType(Part(c, "pboxTransLv"), PictureBox).BackgroundImage)

@@ -42,6 +42,8 @@ Public Class PaintBoxTests
         Assert.Equal(Color.Yellow.ToArgb(), At(box, 45, 30))
         box.Undo()
         Assert.Equal(red.ToArgb(), At(box, 45, 10))
+        box.Undo()
+        Assert.Equal(Color.White.ToArgb(), At(box, 45, 10))
     End Sub
 
     <Theory, MemberData(NameOf(Canvases))>
@@ -82,6 +84,7 @@ Public Class PaintBoxTests
         box.Undo()
         Using bmp As Bitmap = Picture(box)
             Assert.Equal(New Size(200, 120), bmp.Size)
+            Assert.Equal(Color.White.ToArgb(), bmp.GetPixel(150, 100).ToArgb())
         End Using
         box.DrawLineByEllipse(Color.Blue, 170, 100, 170, 100, 5, 5)
         box.Reflect()
