@@ -28,7 +28,7 @@ Public Class LayerPaintBox
         ClearBackImage(_baseBmp, Me.BackColor)
 
         _transparentImage = New Bitmap(Me.Width, Me.Height)
-        MakeTranslateImage(_transparentImage)
+        MakeTransparentImage(_transparentImage)
         maxH = Me.Height
         maxW = Me.Width
     End Sub
@@ -326,7 +326,7 @@ Public Class LayerPaintBox
     ''' <summary>
     ''' Picをリサイズする。
     ''' </summary>
-    Private Sub PaintBox_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
+    Private Sub LayerPaintBox_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
         ' The bitmaps only ever grow. maxW and maxH keep the largest size seen, and shrinking the
         ' control keeps the larger buffers.
         If maxH >= Me.Height And maxW >= Me.Width Then Return
@@ -341,7 +341,7 @@ Public Class LayerPaintBox
 
         '透け透け
         _transparentImage = New Bitmap(maxW, maxH)
-        MakeTranslateImage(_transparentImage)
+        MakeTransparentImage(_transparentImage)
         '上写像
         _topImage = CType(_transparentImage.Clone, System.Drawing.Bitmap)
         '下写像を書き込み
@@ -372,7 +372,7 @@ Public Class LayerPaintBox
     ''' 指定サイズの透過画像を作成する
     ''' </summary>
     ''' <param name="bmp">作成する位置</param>
-    Private Sub MakeTranslateImage(ByRef bmp As Bitmap)
+    Private Sub MakeTransparentImage(ByRef bmp As Bitmap)
 
         Dim col As Color = Color.FromArgb(0, 255, 255, 255)
         Dim br As SolidBrush = New SolidBrush(col)

@@ -25,7 +25,7 @@ Public Class PaintBox
         _baseBmp = New Bitmap(Me.Width, Me.Height)
         ClearBackImage(_baseBmp, Me.BackColor)
         _transparentImage = New Bitmap(Me.Width, Me.Height)
-        MakeTranslateImage(_transparentImage)
+        MakeTransparentImage(_transparentImage)
         maxH = Me.Height
         maxW = Me.Width
 
@@ -118,9 +118,9 @@ Public Class PaintBox
         Dim b As New SolidBrush(Color.FromArgb(255, color.R, color.G, color.B))
 
         ' Centres the ellipse on the point instead of using it as the top-left corner.
-        Dim gradientRect As RectangleF = New RectangleF(-width / 2.0F, -height / 2.0F, width, height)
+        Dim ellipseRect As RectangleF = New RectangleF(-width / 2.0F, -height / 2.0F, width, height)
 
-        gradientRect.Offset(point1)
+        ellipseRect.Offset(point1)
         Dim xLen As Single = point2.X - point1.X
         Dim yLen As Single = point2.Y - point1.Y
         ' Stepping by the larger of the two distances moves each ellipse at most one pixel per
@@ -129,11 +129,11 @@ Public Class PaintBox
         Dim gra As System.Drawing.Graphics = Graphics.FromImage(_topImage)
         gra.SmoothingMode = smooth
         For i As Integer = 0 To CInt(loopCount)
-            gra.FillEllipse(b, gradientRect)
+            gra.FillEllipse(b, ellipseRect)
             ' Equal points give a zero count, so one ellipse is filled and no division by zero
             ' happens.
             If loopCount <> 0 Then
-                gradientRect.Offset(xLen / loopCount, yLen / loopCount)
+                ellipseRect.Offset(xLen / loopCount, yLen / loopCount)
             End If
         Next
         gra.Dispose()
@@ -259,7 +259,7 @@ Public Class PaintBox
         If maxW <= Me.Width Then : maxW = Me.Width : End If
         tmpIMG = DirectCast(_baseBmp.Clone(), Bitmap)
         _transparentImage = New Bitmap(maxW, maxH)
-        MakeTranslateImage(_transparentImage)
+        MakeTransparentImage(_transparentImage)
         _topImage = DirectCast(_transparentImage.Clone(), Bitmap)
         _baseBmp.Dispose()
         _baseBmp = New Bitmap(maxW, maxH)
@@ -285,7 +285,7 @@ Public Class PaintBox
         Me.Refresh()
     End Sub
 
-    Private Sub MakeTranslateImage(ByRef bmp As Bitmap)
+    Private Sub MakeTransparentImage(ByRef bmp As Bitmap)
         Dim g As Graphics
         Dim col As Color = Color.FromArgb(0, 255, 255, 255)
         Dim solid As New SolidBrush(col)
