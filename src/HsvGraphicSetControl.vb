@@ -2,8 +2,7 @@ Public Class HsvGraphicSetControl
 
     ''' <summary>
     ''' Ring radii in pixels. OUTSIDE also sizes the SV plate bitmap to 80x80, the size of
-    ''' pboxSVplate. pboxColorCircle_MouseDown repeats 60 and 80 as literals, so change them
-    ''' together.
+    ''' pboxSVplate.
     ''' </summary>
     Private Const INSIDE As Integer = 60
     Private Const OUTSIDE As Integer = 80
@@ -297,9 +296,7 @@ Public Class HsvGraphicSetControl
         Get
             Dim c = HsvColorSetControl.HSVtoRGB(Me.H, Me.S, Me.V)
 
-            Dim ansColor = Drawing.Color.FromArgb(Me.Transparency, c.R, c.G, c.B)
-
-            Return ansColor
+            Return Drawing.Color.FromArgb(Me.Transparency, c.R, c.G, c.B)
         End Get
         Set(ByVal value As Color)
 
@@ -340,7 +337,7 @@ Public Class HsvGraphicSetControl
         Dim center As New PointF(Me.pboxColorCircle.Width / 2, Me.pboxColorCircle.Height / 2)
         Dim distance = (e.X - center.X) * (e.X - center.X) + (e.Y - center.Y) * (e.Y - center.Y)
         ' Presses off the ring are ignored; any mouse button starts a drag.
-        If 60 * 60 > distance Or distance > 80 * 80 Then Exit Sub
+        If INSIDE * INSIDE > distance Or distance > OUTSIDE * OUTSIDE Then Exit Sub
 
         flagColorCircle = True
     End Sub
@@ -361,7 +358,6 @@ Public Class HsvGraphicSetControl
 
     Private Sub ColorCircleSet(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         Dim center As New PointF(Me.pboxColorCircle.Width / 2, Me.pboxColorCircle.Height / 2)
-        Dim distance = (e.X - center.X) * (e.X - center.X) + (e.Y - center.Y) * (e.Y - center.Y)
 
         Dim newH = GetAngle(center, New PointF(e.X, e.Y))
 
