@@ -70,8 +70,7 @@ Public Class RGBColorSetControl
 
             ' The swatch is always drawn fully opaque. Transparency shows only in the alpha label
             ' and bar.
-            Dim t As Color = Color.FromArgb(255, _color.R, _color.G, _color.B)
-            pboxSelected.BackColor = t
+            pboxSelected.BackColor = Color.FromArgb(255, _color.R, _color.G, _color.B)
 
             ' This is raised on every set, even when the value is unchanged, and once for each
             ' step button press.
@@ -93,14 +92,12 @@ Public Class RGBColorSetControl
     End Property
 
     Private Sub SetButtonState(ByVal flag As Boolean)
-        Dim BoolShow As Boolean = True
-        Dim BoolUnShow As Boolean = False
         Dim ctlBtns As Button() = New Button() {btnAlfaLvDown, btnAlfaLvUp, btnBlueLvDown, btnBlueLvUp, btnGreenLvDown, btnGreenLvUp, btnRedLvDown, btnRedLvUp}
         Dim ctlPics As PictureBox() = New PictureBox() {pboxAlfaLv, pboxBlueLv, pboxGreenLv, pboxRedLv}
 
         ' When the buttons are hidden, the bars widen from 51 to 75 to fill the space the buttons
         ' leave.
-        If flag = BoolUnShow Then
+        If Not flag Then
             For Each t As Button In ctlBtns
                 t.Visible = False
             Next
@@ -108,7 +105,7 @@ Public Class RGBColorSetControl
             For Each t As PictureBox In ctlPics
                 t.Width = 75
             Next
-        ElseIf flag = BoolShow Then
+        Else
             For Each t As Button In ctlBtns
                 t.Visible = True
             Next
@@ -139,8 +136,7 @@ Public Class RGBColorSetControl
             lblGreenLv.Text = CStr(_color.G)
             lblAlfaLv.Text = CStr(_color.A)
 
-            Dim t As Color = Color.FromArgb(255, _color.R, _color.G, _color.B)
-            pboxSelected.BackColor = t
+            pboxSelected.BackColor = Color.FromArgb(255, _color.R, _color.G, _color.B)
 
         End Set
     End Property
@@ -200,7 +196,7 @@ Public Class RGBColorSetControl
 
         Dim x As Integer
         x = CInt(Color.G * (pboxGreenLv.Width - 1) / 255)
-        e.Graphics.DrawLine(Pens.White, x, 0, x, pboxRedLv.Height)
+        e.Graphics.DrawLine(Pens.White, x, 0, x, pboxGreenLv.Height)
     End Sub
 
     Private Sub pboxBlueLv_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pboxBlueLv.Paint
