@@ -108,7 +108,7 @@ Public Class BrushSetControl
         ' (0,0) to (10,4) gives 10 steps of (1, 0.4).
         Dim reDraw As Single = IIf(Math.Abs(dx) > Math.Abs(dy), Math.Abs(dx), Math.Abs(dy))
         ' fill is passed ByVal, so moving it here leaves the caller's rectangle unchanged.
-        fill.Offset(CType(point1, PointF))
+        fill.Offset(point1)
         For i As Integer = 0 To reDraw
             g.FillEllipse(brush, fill)
             ' When both points are equal the count is zero, the division is skipped and the loop

@@ -139,8 +139,7 @@ Public Class ColorSetControl2
             With Me.HsvGraphicSetControl1
                 ' Alpha comes from the transparency bar rather than Color.A, e.g. Transparency 128
                 ' over white gives ARGB (128, 255, 255, 255) in the RGB view.
-                Dim setColor As System.Drawing.Color = System.Drawing.Color.FromArgb(.Transparency, .Color.R, .Color.G, .Color.B)
-                Me.RgbColorSetControl1.Color = setColor
+                Me.RgbColorSetControl1.Color = System.Drawing.Color.FromArgb(.Transparency, .Color.R, .Color.G, .Color.B)
             End With
 
             RaiseEvent ColorChanged(Me, New EventArgs)

@@ -197,7 +197,7 @@ Public Class PaintBox
             Return CInt(_transparent * 255F)
         End Get
         Set(ByVal value As Integer)
-            _transparent = CInt(value) / 255F
+            _transparent = value / 255F
         End Set
     End Property
 
